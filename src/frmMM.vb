@@ -105,7 +105,8 @@ Public Class frmMM
         Next
 
         If (Me.chkソート.Checked) Then リストソート(3, Windows.Forms.SortOrder.Ascending)
-        ' After a drop the first row is selected, which shows its play mode in the radio buttons.
+        ' After a drop the first row, if any, is selected, which shows its play mode in the radio buttons.
+        If (Me.lstTTL.Items.Count = 0) Then Exit Sub
         Me.lstTTL.Items.Item(0).Selected = True
 
     End Sub
@@ -244,9 +245,10 @@ Public Class frmMM
             Dim lsiWRK As ListViewItem = Me.lstTTL.Items.Item(lngLOP)
             If (CBool(lsiWRK.SubItems(8).Text)) Then
                 lngCNT += 1 '実際にMLK内にMIDIが保存されている場合はカウント
-                ' With the excess option on, the last song stored in the file takes every byte
-                ' from its offset to the end of the file, not just its recorded size.
-                If (Me.chk超過.Checked And bytOLD(0) = lngCNT) Then
+                ' With the excess option on, the last song stored in the file (the offset in the
+                ' header's last entry, wherever its row is sorted) takes every byte from its offset
+                ' to the end of the file, not just its recorded size.
+                If (Me.chk超過.Checked And BitConverter.ToUInt32(bytOLD, bytOLD(0) * 9 - 7) = Val(lsiWRK.SubItems(5).Text)) Then
                     ' Example: a 5000-byte file with the last song at offset 4000 gives 1000
                     ' bytes, even if its recorded size is 900.
                     lngLNG = bytOLD.Length - Val(lsiWRK.SubItems(5).Text)
@@ -387,8 +389,8 @@ Public Class frmMM
 
         If (Not (bolOLD)) Then Exit Sub
 
-        ' The file is assumed to be at least 8 bytes long.
-        Buffer.BlockCopy(bytOLD, 0, bytWRK, 0, 8)
+        ' A file shorter than 8 bytes, such as an empty list's one-byte MLK, fills only its length.
+        Buffer.BlockCopy(bytOLD, 0, bytWRK, 0, Math.Min(bytOLD.Length, 8))
 
         Dim lngCNT As Integer
 

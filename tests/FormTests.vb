@@ -121,6 +121,8 @@ Public Class FormTests
     <Fact>
     Public Sub DroppedMidiFilesAreAppendedSortedByName()
         Dim b = WriteFile("b.mid", Song(10, 1)), a = WriteFile("a.mid", Song(20, 2))
+        Drop(frm.lstTTL, WriteFile("notes.txt", Song(1, 0)))
+        Assert.Equal(0, frm.lstTTL.Items.Count)
 
         Assert.Equal(DragDropEffects.Copy, Drop(frm.lstTTL, b, a))
 
@@ -194,16 +196,20 @@ Public Class FormTests
 
     <Fact>
     Public Sub TrailingBytesShowTheLabelAndGoToTheLastSongWithTheExcessOption()
-        Dim one = Song(3, 0), two = Song(4, 9)
-        TypeAndEnter(WriteFile("s.mlk", Mlk({0, 2}, {one, two}, {7, 7})))
+        Dim songs = Enumerable.Range(0, 20).Select(Function(i) Song(i + 3, i)).ToArray()
+        TypeAndEnter(WriteFile("s.mlk", Mlk(New Integer(19) {}, songs, {7, 7})))
         Assert.Equal("サイズ超過あり", frm.lblサイズ.Text)
+        'The drop sorts the list by name, which moves the stored songs.
+        Drop(frm.lstTTL, WriteFile("z.mid", Song(5, 50)))
+        Dim outDir = Directory.CreateDirectory(Path.Combine(dir, "out")).FullName
 
         frm.chk超過.Checked = True
-        Answer(Folder(dir))
+        Answer(Folder(outDir))
         frm.btnMID保存.PerformClick()
 
-        Assert.Equal(one, IO.File.ReadAllBytes(Path.Combine(dir, "s000.MID")))
-        Assert.Equal(two.Concat(New Byte() {7, 7}), IO.File.ReadAllBytes(Path.Combine(dir, "s001.MID")))
+        Dim files = Directory.GetFiles(outDir).Select(AddressOf IO.File.ReadAllBytes).ToArray()
+        Assert.Equal(20, files.Length)
+        Assert.All(files, Sub(f) Assert.Equal(If(f(0) = 19, songs(19).Concat({7, 7}), songs(f(0))), f))
     End Sub
 
     <Fact>
