@@ -223,7 +223,7 @@ Public Class frmMM
     '// MIDI保存ボタン・クリック
     '//////////////////////////////////////////////////////////////////////////////////////////////////////////////////////
     Private Sub btnMID保存_Click(sender As System.Object, e As System.EventArgs) Handles btnMID保存.Click
-        Dim bytDES() As Byte, lngCNT As Integer, lngLNG As Integer
+        Dim bytDES() As Byte, lngLNG As Integer
         Dim strDIR As String = ""
 
         ' Extracting needs the loaded file bytes. Rows that only came from dropped files are
@@ -244,7 +244,6 @@ Public Class frmMM
 
             Dim lsiWRK As ListViewItem = Me.lstTTL.Items.Item(lngLOP)
             If (CBool(lsiWRK.SubItems(8).Text)) Then
-                lngCNT += 1 '実際にMLK内にMIDIが保存されている場合はカウント
                 ' With the excess option on, the last song stored in the file (the offset in the
                 ' header's last entry, wherever its row is sorted) takes every byte from its offset
                 ' to the end of the file, not just its recorded size.
@@ -384,13 +383,9 @@ Public Class frmMM
         ' The old bytes are replaced before the read, so a failed load leaves no stale data
         ' behind.
         bytOLD = New Byte(0) {}
-        Dim bytWRK(7) As Byte
         bolOLD = バイナリ読込(Me.txtMLK.Text, bytOLD)
 
         If (Not (bolOLD)) Then Exit Sub
-
-        ' A file shorter than 8 bytes, such as an empty list's one-byte MLK, fills only its length.
-        Buffer.BlockCopy(bytOLD, 0, bytWRK, 0, Math.Min(bytOLD.Length, 8))
 
         Dim lngCNT As Integer
 
