@@ -282,7 +282,7 @@ Public Class frmMM
         Dim strPAT As String = ""
         Dim bytSAV(0) As Byte
         Dim bytDAT(0) As Byte
-        Dim i As Integer, j As Integer, k As Integer, l As UInt32, m As Integer, mRTN() As Byte
+        Dim i As Integer, j As Integer, l As UInt32, m As Integer, mRTN() As Byte
 
 
         'MLK保存。ファイル名なし及び選択キャンセルでこの作業を中止
@@ -293,8 +293,7 @@ Public Class frmMM
         j = 9
         ' The header is 1 count byte plus 9 bytes per song, and song data starts right after it.
         ' Example: 2 songs give 1 + 9×2 = 19.
-        k = i + (j * Me.lstTTL.Items.Count)
-        l = k
+        l = i + (j * Me.lstTTL.Items.Count)
 
         'MLK書込用データのMIDIデータ先頭位置をリストに書き込む
         For m = 0 To Me.lstTTL.Items.Count - 1
@@ -310,7 +309,7 @@ Public Class frmMM
         'テキスト上で設定したMIDIファイル数をバイナリデータとして先頭1バイトに書き込む
         ReDim bytSAV(l - 1)
         ' This fits a byte because the list is capped at 255 rows.
-        bytSAV(0) = Val(Me.lstTTL.Items.Count)
+        bytSAV(0) = Me.lstTTL.Items.Count
 
         'リスト件数のサイズでMLKデータを作成
         For m = 0 To lstTTL.Items.Count - 1
