@@ -386,13 +386,13 @@ Public Class frmMM
 
         If (Not (bolOLD)) Then Exit Sub
 
-        Dim lngCNT As Integer
+        Dim lngPOS As Integer
 
         ' The loop runs as many times as byte 0 says. A count of 0 gives an empty list.
         For i As Integer = 0 To bytOLD(0) - 1
 
             ' Entry i starts at 1 + 9×i. Example: entry 2 starts at byte 19.
-            lngCNT = i * 9 + 1
+            lngPOS = i * 9 + 1
 
             Dim lsiWRK As New ListViewItem
 
@@ -402,9 +402,9 @@ Public Class frmMM
 
             With lsiWRK
                 .SubItems(1).Text = i
-                .SubItems(2).Text = Format(bytOLD(lngCNT), "00")
-                .SubItems(5).Text = BitConverter.ToUInt32(bytOLD, lngCNT + 1)
-                .SubItems(6).Text = BitConverter.ToUInt32(bytOLD, lngCNT + 1 + 4)
+                .SubItems(2).Text = Format(bytOLD(lngPOS), "00")
+                .SubItems(5).Text = BitConverter.ToUInt32(bytOLD, lngPOS + 1)
+                .SubItems(6).Text = BitConverter.ToUInt32(bytOLD, lngPOS + 1 + 4)
                 .SubItems(8).Text = "True"
             End With
 
